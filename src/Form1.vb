@@ -506,61 +506,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub PictureBox4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim purchasehtml As String
-        Dim da As New MySqlDataAdapter
-        Dim con As MySqlConnection
-        Dim cmd As New MySqlCommand
-
-        CheckCPUID()
-
-        Dim tmpFullName
-        Dim tmpEmailAddress
-        Dim insertsqlstring
-        Dim tmpQty
-
-        tmpFullName = InputBox("Please input your input your first and last name to purchase: ", "Access Database Linker Registration")
-        tmpEmailAddress = InputBox("Please input your paypal email address you will use for purchase: ", "Access Database Linker Registration")
-        tmpQty = InputBox("Please enter the quantity you wish to purchase: ", "Access Database Linker Registration")
-
-        Dim mailconn As String
-        mailconn = "Server=db.vendor.example;Database=vendor_fekeys;Uid=<db-user>;Pwd=<db-password>;Connect Timeout=30;"
-
-        con = New MySqlConnection(mailconn)
-
-        insertsqlstring = "INSERT INTO RegistrationKeys(FullName,EmailAddress,PurchaseComplete,QtyOrdered,QtyUsed) VALUES(@FullName,@EmailAddress,@PC,@QtyOrdered,@QtyUsed)"
-
-        con.Open()
-
-        cmd.Connection = con
-        cmd.CommandText = insertsqlstring
-        da.SelectCommand = cmd
-
-        cmd.Parameters.AddWithValue("@FullName", tmpFullName)
-        cmd.Parameters.AddWithValue("@EmailAddress", tmpEmailAddress)
-        cmd.Parameters.AddWithValue("@PC", "No")
-        cmd.Parameters.AddWithValue("@QtyOrdered", tmpQty)
-        cmd.Parameters.AddWithValue("@QtyUsed", "0")
-
-        cmd.ExecuteNonQuery()
-
-        con.Close()
-
-        Dim tmpQuantityHTML
-        tmpQuantityHTML = "<input type='hidden' name='quantity' value='" + tmpQty + "'" + ">"
-
-        purchasehtml = "<form action='https://www.paypal.com/cgi-bin/webscr' method='post'><input type='hidden' name='cmd' value='_xclick'><input type='hidden' name='business' value='payments@vendor.example'>" + _
-"<input type='hidden' name='item_name' value='FELoader'><input type='hidden' name='item_number' value=''>" + _
-"<input type='hidden' name='amount' value='4.99'><input type='hidden' name='currency_code' value='USD'>"
-        purchasehtml += tmpQuantityHTML
-
-        purchasehtml += "<input type='hidden' name='shipping' value='0'><input type='hidden' name='shipping2' value='0'>" + _
-"<input type='hidden' name='bn' value='ButtonFactory.PayPal.001'><input type='image' name='add' src='http://www.powersellersunite.com/buttonfactory/x-click-but5.gif'>" + _
-"</form>"
-
-    End Sub
-
-    Private Sub CheckCPUID()
+    Public Sub CheckCPUID()
         'Code to get cpu serial number
         Dim mib As System.Management.ManagementObject
         Dim mics As System.Management.ManagementObjectCollection
@@ -645,7 +591,7 @@ Public Class Form1
         Try
 
             If tmpEmailAddress <> "" Then
-                If My.Computer.Network.Ping("www.google.com", 1000) Then
+                If My.Computer.Network.Ping(System.Configuration.ConfigurationManager.AppSettings("PingHost"), 1000) Then
 
                     ProgressBar1.Value = 10
                     Refresh()
@@ -656,7 +602,7 @@ Public Class Form1
                     Refresh()
 
                     Dim tmpserver As String
-                    tmpserver = "Server=db.vendor.example;Database=fekeys;Uid=<db-user>;Pwd=<db-password>;Connect Timeout=30;"
+                    tmpserver = System.Configuration.ConfigurationManager.AppSettings("KeyDatabase")
 
                     Dim newconn As New MySqlConnection(tmpserver)
                     Dim sqlstring
@@ -683,7 +629,7 @@ Public Class Form1
                     ProgressBar1.Value = 50
                     If reader.HasRows = True Then
                         If reader(2) = True Then
-                            If reader(4) <= reader(3) Then
+                            If reader(4) < reader(3) Then
                                 newconn.Close()
                                 newconn.Open()
                                 cmd.Connection = newconn
