@@ -31,7 +31,12 @@ Friend Module Machine
         End Using
     End Function
 
-    ' Shows the form, answering the InputBoxes it opens in turn; returns the text of each message box it shows.
+    ' Clicks "Register This Client" on a started Form1, giving the email; returns the messages shown.
+    Friend Function Register(ByVal f As Form1, ByVal email As String) As List(Of String)
+        Return Answer(AddressOf f.Button10.PerformClick, email)
+    End Function
+
+    ' Runs the action, answering the InputBoxes it opens in turn; returns the text of each message box shown.
     Friend Function Answer(ByVal action As Action, ByVal ParamArray answers() As String) As List(Of String)
         Dim pending As New Queue(Of String)(answers)
         Dim messages As New List(Of String)

@@ -11,7 +11,7 @@ Public Class PurchaseTests
         InstallBlankPN()
         Using f As New Form1
             f.Show()
-            Assert.StartsWith("Your purchase has not yet been finalized", Assert.Single(Answer(AddressOf f.Button10.PerformClick, email)))
+            Assert.StartsWith("Your purchase has not yet been finalized", Assert.Single(Register(f, email)))
         End Using
     End Sub
 

@@ -1,10 +1,5 @@
 Public Class RegistrationTests
 
-    ' Clicks "Register This Client" on a started Form1, giving the email; returns the messages shown.
-    Private Shared Function Register(ByVal f As Form1, ByVal email As String) As List(Of String)
-        Return Answer(AddressOf f.Button10.PerformClick, email)
-    End Function
-
     <Fact>
     Public Sub RegisterPaidOrderRegistersThisMachine()
         InstallBlankPN()

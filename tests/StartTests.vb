@@ -39,11 +39,11 @@ Public Class StartTests
     <Fact>
     Public Sub MacThatIsNotThisMachinesStaysTrial()
         InstallBlankPN()
-        Dim f As New Form1
-        f.writeIni(PNIni, "Registration", "MACAddress", "00:00:00:00:00:00")
-        f.Show()
-        Assert.Equal("Status: Trial Version.", f.ToolStripStatusLabel1.Text)
-        f.Close()
+        Using f As New Form1
+            f.writeIni(PNIni, "Registration", "MACAddress", "00:00:00:00:00:00")
+            f.Show()
+            Assert.Equal("Status: Trial Version.", f.ToolStripStatusLabel1.Text)
+        End Using
     End Sub
 
 End Class
