@@ -7,7 +7,7 @@ Imports System.Management
 Imports System.Drawing.Printing
 Imports MySql.Data.MySqlClient
 
-Imports System.Runtime.InteropServices ' Import this namespace
+Imports System.Runtime.InteropServices
 
 Public Class Form1
 
